@@ -227,4 +227,298 @@ namespace AxlorbeVia
             errDesc = e.errDesc;
         }
     }
+
+    // Hosts the editor control in place of System.Windows.Forms.AxHost, which has no
+    // ActiveX support under Mono; the control's events reach it through the multicaster.
+    public class AxHTMLed : System.Windows.Forms.Control, System.ComponentModel.ISupportInitialize
+    {
+        private lorbeVia.HTMLed ocx;
+
+        private AxHTMLedEventMulticaster eventMulticaster;
+
+        private System.Windows.Forms.AxHost.State ocxState;
+
+        public AxHTMLed()
+        {
+            this.ocx = new lorbeVia.HTMLed();
+            this.ocx.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.Controls.Add(this.ocx);
+            this.eventMulticaster = new AxHTMLedEventMulticaster(this);
+            this.ocx.Advise(this.eventMulticaster);
+        }
+
+        // The editor keeps no persisted state: what the designer sets is kept, nothing to restore.
+        public System.Windows.Forms.AxHost.State OcxState
+        {
+            get { return this.ocxState; }
+            set { this.ocxState = value; }
+        }
+
+        public virtual string DocumentHTML
+        {
+            get { return this.ocx.DocumentHTML; }
+            set { this.ocx.DocumentHTML = value; }
+        }
+
+        public virtual string LocalImageStore
+        {
+            get { return this.ocx.LocalImageStore; }
+            set { this.ocx.LocalImageStore = value; }
+        }
+
+        public virtual bool UploadImages
+        {
+            get { return this.ocx.UploadImages; }
+            set { this.ocx.UploadImages = value; }
+        }
+
+        public virtual string CSSText
+        {
+            get { return this.ocx.CSSText; }
+            set { this.ocx.CSSText = value; }
+        }
+
+        public virtual string BaseURL
+        {
+            get { return this.ocx.BaseURL; }
+            set { this.ocx.BaseURL = value; }
+        }
+
+        public virtual bool EditorEnabled
+        {
+            get { return this.ocx.EditorEnabled; }
+            set { this.ocx.EditorEnabled = value; }
+        }
+
+        public virtual string FTPHost
+        {
+            get { return this.ocx.FTPHost; }
+            set { this.ocx.FTPHost = value; }
+        }
+
+        public virtual string FTPInitDir
+        {
+            get { return this.ocx.FTPInitDir; }
+            set { this.ocx.FTPInitDir = value; }
+        }
+
+        public virtual bool FTPPassive
+        {
+            get { return this.ocx.FTPPassive; }
+            set { this.ocx.FTPPassive = value; }
+        }
+
+        public virtual string FTPPassword
+        {
+            get { return this.ocx.FTPPassword; }
+            set { this.ocx.FTPPassword = value; }
+        }
+
+        public virtual string FTPSaveToURL
+        {
+            get { return this.ocx.FTPSaveToURL; }
+            set { this.ocx.FTPSaveToURL = value; }
+        }
+
+        public virtual lorbeVia.ed_FTPTransferType FTPTransferType
+        {
+            get { return this.ocx.FTPTransferType; }
+            set { this.ocx.FTPTransferType = value; }
+        }
+
+        public virtual string FTPUser
+        {
+            get { return this.ocx.FTPUser; }
+            set { this.ocx.FTPUser = value; }
+        }
+
+        public virtual bool ShowFTPDialog
+        {
+            get { return this.ocx.ShowFTPDialog; }
+            set { this.ocx.ShowFTPDialog = value; }
+        }
+
+        public event System.EventHandler EndImageUpload;
+
+        public event System.EventHandler BeginImageUpload;
+
+        public event __HTMLed_ToolButtonClickEventHandler ToolButtonClick;
+
+        public event __HTMLed_SpellCheckCompleteEventHandler SpellCheckComplete;
+
+        public event __HTMLed_FTPTransferProgressEventHandler FTPTransferProgress;
+
+        public event __HTMLed_ASCIIKeyPressEventHandler ASCIIKeyPress;
+
+        public event __HTMLed_FTPErrorEventHandler FTPError;
+
+        public event __HTMLed_FTPSuccessEventHandler FTPSuccess;
+
+        public event __HTMLed_ErrorEventHandler Error;
+
+        public virtual void setLicenceKey(string key)
+        {
+            this.ocx.setLicenceKey(key);
+        }
+
+        public virtual void Open_document()
+        {
+            this.ocx.Open_document();
+        }
+
+        public virtual void Save_document()
+        {
+            this.ocx.Save_document();
+        }
+
+        public virtual void Save_document(string path, bool promptUser)
+        {
+            this.ocx.Save_document(path, promptUser);
+        }
+
+        public virtual int CountLocalImages()
+        {
+            return this.ocx.CountLocalImages();
+        }
+
+        public virtual void UploadAllImages()
+        {
+            this.ocx.UploadAllImages();
+        }
+
+        public virtual bool PutFileFTP(string localFile, string remoteFile)
+        {
+            return this.ocx.PutFileFTP(localFile, remoteFile);
+        }
+
+        public virtual void cut_document()
+        {
+            this.ocx.cut_document();
+        }
+
+        public virtual void copy_document()
+        {
+            this.ocx.copy_document();
+        }
+
+        public virtual void paste_document()
+        {
+            this.ocx.paste_document();
+        }
+
+        public virtual void undo_document()
+        {
+            this.ocx.undo_document();
+        }
+
+        public virtual void redo_document()
+        {
+            this.ocx.redo_document();
+        }
+
+        public virtual void SpellCheck()
+        {
+            this.ocx.SpellCheck();
+        }
+
+        public virtual void Insert_Image_NoFTP()
+        {
+            this.ocx.Insert_Image_NoFTP();
+        }
+
+        public virtual string GetCurrentSelection(bool asHTML)
+        {
+            return this.ocx.GetCurrentSelection(asHTML);
+        }
+
+        public virtual void InsertAtCursor(string html, lorbeVia.ed_InsertType where)
+        {
+            this.ocx.InsertAtCursor(html, where);
+        }
+
+        public virtual void FormatSelection(string startTag, string endTag)
+        {
+            this.ocx.FormatSelection(startTag, endTag);
+        }
+
+        public virtual void BeginInit()
+        {
+        }
+
+        public virtual void EndInit()
+        {
+        }
+
+        internal void RaiseOnEndImageUpload(object sender, System.EventArgs e)
+        {
+            if ((this.EndImageUpload != null))
+            {
+                this.EndImageUpload(sender, e);
+            }
+        }
+
+        internal void RaiseOnBeginImageUpload(object sender, System.EventArgs e)
+        {
+            if ((this.BeginImageUpload != null))
+            {
+                this.BeginImageUpload(sender, e);
+            }
+        }
+
+        internal void RaiseOnToolButtonClick(object sender, __HTMLed_ToolButtonClickEvent e)
+        {
+            if ((this.ToolButtonClick != null))
+            {
+                this.ToolButtonClick(sender, e);
+            }
+        }
+
+        internal void RaiseOnSpellCheckComplete(object sender, __HTMLed_SpellCheckCompleteEvent e)
+        {
+            if ((this.SpellCheckComplete != null))
+            {
+                this.SpellCheckComplete(sender, e);
+            }
+        }
+
+        internal void RaiseOnFTPTransferProgress(object sender, __HTMLed_FTPTransferProgressEvent e)
+        {
+            if ((this.FTPTransferProgress != null))
+            {
+                this.FTPTransferProgress(sender, e);
+            }
+        }
+
+        internal void RaiseOnASCIIKeyPress(object sender, __HTMLed_ASCIIKeyPressEvent e)
+        {
+            if ((this.ASCIIKeyPress != null))
+            {
+                this.ASCIIKeyPress(sender, e);
+            }
+        }
+
+        internal void RaiseOnFTPError(object sender, __HTMLed_FTPErrorEvent e)
+        {
+            if ((this.FTPError != null))
+            {
+                this.FTPError(sender, e);
+            }
+        }
+
+        internal void RaiseOnFTPSuccess(object sender, __HTMLed_FTPSuccessEvent e)
+        {
+            if ((this.FTPSuccess != null))
+            {
+                this.FTPSuccess(sender, e);
+            }
+        }
+
+        internal void RaiseOnError(object sender, __HTMLed_ErrorEvent e)
+        {
+            if ((this.Error != null))
+            {
+                this.Error(sender, e);
+            }
+        }
+    }
 }

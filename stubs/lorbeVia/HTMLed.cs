@@ -36,6 +36,10 @@ namespace lorbeVia
         private readonly ToolStrip toolBar = new ToolStrip();
         private readonly RichTextBox text = new RichTextBox();
         private readonly MethodInvoker[] actions;
+        // Mono's RichTextBox undoes pasted text at the wrong place: the editor keeps its own
+        // history of the text, each change a step, loading a document clears it.
+        private readonly Stack<string> done = new Stack<string>(), undone = new Stack<string>();
+        private string shown = "";
         private __HTMLed sink;
 
         // Kept as set: the stand-in renders nothing and shows no FTP dialog.
@@ -50,17 +54,28 @@ namespace lorbeVia
                 delegate { InsertImage(UploadImages); } };
             toolBar.Name = "Standard";
             foreach (string name in new[] { "Cut", "Copy", "Paste", "Undo", "Redo", "Image" })
-                toolBar.Items.Add(name);
-            toolBar.ItemClicked += ToolBarItemClicked;
+                toolBar.Items.Add(name, null, ToolBarButtonClick);
             text.Dock = DockStyle.Fill;
             text.KeyPress += TextKeyPress;
+            text.TextChanged += delegate
+            {
+                if (text.Text == shown)
+                    return;
+                done.Push(shown);
+                undone.Clear();
+                shown = text.Text;
+            };
             Controls.Add(text);
             Controls.Add(toolBar);
         }
 
         public void Advise(__HTMLed sink) { this.sink = sink; }
 
-        public string DocumentHTML { get { return text.Text; } set { text.Text = value; } }
+        public string DocumentHTML
+        {
+            get { return text.Text; }
+            set { Display(value); done.Clear(); undone.Clear(); }
+        }
 
         public bool EditorEnabled
         {
@@ -76,9 +91,23 @@ namespace lorbeVia
 
         public void cut_document() { text.Cut(); }
         public void copy_document() { text.Copy(); }
-        public void paste_document() { text.Paste(); }
-        public void undo_document() { text.Undo(); }
-        public void redo_document() { text.Redo(); }
+        public void paste_document() { text.Paste(DataFormats.GetFormat(DataFormats.Text)); }
+        public void undo_document() { Step(done, undone); }
+        public void redo_document() { Step(undone, done); }
+
+        private void Step(Stack<string> from, Stack<string> to)
+        {
+            if (from.Count == 0)
+                return;
+            to.Push(text.Text);
+            Display(from.Pop());
+        }
+
+        private void Display(string html)
+        {
+            shown = html;
+            text.Text = html;
+        }
 
         public string GetCurrentSelection(bool asHTML)
         {
@@ -222,14 +251,15 @@ namespace lorbeVia
 
         private void RaiseError(int errNo, string errDesc) { sink.Error(ref errNo, ref errDesc); }
 
-        private void ToolBarItemClicked(object sender, ToolStripItemClickedEventArgs e)
+        private void ToolBarButtonClick(object sender, EventArgs e)
         {
-            string toolbar = toolBar.Name, buttonName = e.ClickedItem.Text;
-            short index = (short)toolBar.Items.IndexOf(e.ClickedItem);
+            ToolStripItem button = (ToolStripItem)sender;
+            string toolbar = toolBar.Name, buttonName = button.Text;
+            short index = (short)toolBar.Items.IndexOf(button);
             bool cancel = false;
             sink.ToolButtonClick(ref toolbar, ref index, ref buttonName, ref cancel);
             if (!cancel)
-                actions[toolBar.Items.IndexOf(e.ClickedItem)]();
+                actions[toolBar.Items.IndexOf(button)]();
         }
 
         private void TextKeyPress(object sender, KeyPressEventArgs e)

@@ -99,8 +99,10 @@ namespace lorbeVia
         {
             if (from.Count == 0)
                 return;
+            int caret = text.SelectionStart;
             to.Push(text.Text);
             Display(from.Pop());
+            text.SelectionStart = Math.Min(caret, text.TextLength);
         }
 
         private void Display(string html)
@@ -191,7 +193,7 @@ namespace lorbeVia
                 using (FtpWebResponse response = (FtpWebResponse)request.GetResponse())
                 {
                     int code = (int)response.StatusCode;
-                    string message = response.StatusDescription;
+                    string message = response.StatusDescription.TrimEnd();
                     sink.FTPSuccess(ref code, ref message);
                 }
                 return true;

@@ -91,6 +91,7 @@ namespace lorbeVia
 
         public void cut_document() { text.Cut(); }
         public void copy_document() { text.Copy(); }
+        // As text: the document is HTML source, and Mono adds a line end to pasted rich text.
         public void paste_document() { text.Paste(DataFormats.GetFormat(DataFormats.Text)); }
         public void undo_document() { Step(done, undone); }
         public void redo_document() { Step(undone, done); }

@@ -50,6 +50,7 @@ Public Module FormDriver
         Dim button = dialog.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = reply)
         Dim fileName = dialog.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
         If button Is Nothing AndAlso fileName Is Nothing AndAlso pending.Count > 0 Then Return
+        ' Mono's message box draws its text, kept in a field of its own; other dialogs give their title.
         Dim text = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         messages.Add(If(text Is Nothing, dialog.Text, CStr(text.GetValue(dialog))))
         If pending.Count = 0 Then

@@ -3,12 +3,6 @@
 ' One test a job of Form1 (shared/JOBS.md), through its menu and the editor's toolbar.
 Public Class Form1Tests
 
-    Private Shared Function TempFile(name As String, content As String) As String
-        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & name)
-        IO.File.WriteAllText(path, content)
-        Return path
-    End Function
-
     <Fact>
     Public Sub StartShowsTheSampleAndRefusesTheLicenceKey()
         Drive(Sub(form)

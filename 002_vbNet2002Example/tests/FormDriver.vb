@@ -67,6 +67,13 @@ Public Module FormDriver
         button.PerformClick()
     End Sub
 
+    ' A new file of that content in the temporary folder, its name ending in the given suffix.
+    Public Function TempFile(suffix As String, content As String) As String
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & suffix)
+        IO.File.WriteAllText(path, content)
+        Return path
+    End Function
+
     ' The editor's text box and toolbar inside the wrapper, as the user sees them.
     Public Function Editor(form As Form1) As RichTextBox
         Return form.AxHTMLed1.Controls(0).Controls.OfType(Of RichTextBox)().Single()

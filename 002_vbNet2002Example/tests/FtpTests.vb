@@ -4,10 +4,9 @@ Public Class FtpTests
     Private Const Served = "/tmp/ftp-root/editor-vendor.example/www/sample/"
     Private Const SaveToURL = "http://editor-vendor.example/sample/"
 
+    ' A local image file of 5001 bytes: two FTP blocks.
     Private Shared Function Picture() As String
-        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gif")
-        IO.File.WriteAllBytes(path, New Byte(5000) {})
-        Return path
+        Return TempFile(".gif", New String("x"c, 5001))
     End Function
 
     <Fact>

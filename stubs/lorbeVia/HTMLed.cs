@@ -33,6 +33,7 @@ namespace lorbeVia
         // An IMG tag up to its src (group 1) and the src, quoted or not (group 2).
         private const string ImgSrc = @"(<IMG\b[^>]*?\ssrc\s*=\s*)(""[^""]*""|[^\s>]+)";
         private const string WordList = "/usr/share/dict/words";
+        private const string HtmlFiles = "HTML files|*.htm;*.html;*.inc|All files|*.*";
         private readonly ToolStrip toolBar = new ToolStrip();
         private readonly RichTextBox text = new RichTextBox();
         private readonly MethodInvoker[] actions;
@@ -135,7 +136,7 @@ namespace lorbeVia
         {
             using (OpenFileDialog dialog = new OpenFileDialog())
             {
-                dialog.Filter = "HTML files|*.htm;*.html;*.inc|All files|*.*";
+                dialog.Filter = HtmlFiles;
                 if (dialog.ShowDialog(this) != DialogResult.OK)
                     return;
                 try { DocumentHTML = File.ReadAllText(dialog.FileName); }
@@ -150,7 +151,7 @@ namespace lorbeVia
             if (promptUser)
                 using (SaveFileDialog dialog = new SaveFileDialog())
                 {
-                    dialog.Filter = "HTML files|*.htm;*.html;*.inc|All files|*.*";
+                    dialog.Filter = HtmlFiles;
                     dialog.FileName = path;
                     if (dialog.ShowDialog(this) != DialogResult.OK)
                         return;

@@ -80,10 +80,10 @@ Partial Public Class Form1
         AxHTMLed1.FTPHost = "editor-vendor.example"
         AxHTMLed1.FTPInitDir = "editor-vendor.example/www/sample"
         AxHTMLed1.FTPPassive = True
-        AxHTMLed1.FTPPassword = "<ftp-password>"
+        AxHTMLed1.FTPPassword = System.Configuration.ConfigurationManager.AppSettings("FTPPassword")
         AxHTMLed1.FTPSaveToURL = "http://editor-vendor.example/sample/"
         AxHTMLed1.FTPTransferType = lorbeVia.ed_FTPTransferType.ed_FTP_Image
-        AxHTMLed1.FTPUser = "<ftp-user>"
+        AxHTMLed1.FTPUser = System.Configuration.ConfigurationManager.AppSettings("FTPUser")
 
         AxHTMLed1.ShowFTPDialog = False
 
@@ -204,19 +204,19 @@ Partial Public Class Form1
     Private Sub mnuSelInsReplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelInsReplace.Click
         ' The three insert handlers share this snippet and differ only in where it goes relative
         ' to the selection.
-        AxHTMLed1.InsertAtCursor("<A href="""" style=""color=BLUE"">MAILMERGEFIELD</A>", lorbeVia.ed_InsertType.ed_Replace_Selection)
+        AxHTMLed1.InsertAtCursor("<A href="""" style=""color:BLUE"">MAILMERGEFIELD</A>", lorbeVia.ed_InsertType.ed_Replace_Selection)
     End Sub
 
     Private Sub mnuSelInsBefore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelInsBefore.Click
-        AxHTMLed1.InsertAtCursor("<A href="""" style=""color=BLUE"">MAILMERGEFIELD</A>", lorbeVia.ed_InsertType.ed_Insert_before_Selection)
+        AxHTMLed1.InsertAtCursor("<A href="""" style=""color:BLUE"">MAILMERGEFIELD</A>", lorbeVia.ed_InsertType.ed_Insert_before_Selection)
     End Sub
 
     Private Sub mnuSelInsAfter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelInsAfter.Click
-        AxHTMLed1.InsertAtCursor("<A href="""" style=""color=BLUE"">MAILMERGEFIELD</A>", lorbeVia.ed_InsertType.ed_Insert_after_Selection)
+        AxHTMLed1.InsertAtCursor("<A href="""" style=""color:BLUE"">MAILMERGEFIELD</A>", lorbeVia.ed_InsertType.ed_Insert_after_Selection)
     End Sub
 
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
-        AxHTMLed1.FormatSelection("<SPAN style=""color=green"">", "</SPAN>")
+        AxHTMLed1.FormatSelection("<SPAN style=""color:green"">", "</SPAN>")
     End Sub
 
     Private Sub AxHTMLed1_FTPError(ByVal sender As Object, ByVal e As AxlorbeVia.__HTMLed_FTPErrorEvent) Handles AxHTMLed1.FTPError

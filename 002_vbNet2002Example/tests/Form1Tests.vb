@@ -113,7 +113,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub InsertHtmlReplacesPrecedesOrFollowsTheSelection()
-        Const Field = "<A href="""" style=""color=BLUE"">MAILMERGEFIELD</A>"
+        Const Field = "<A href="""" style=""color:BLUE"">MAILMERGEFIELD</A>"
         Drive(Sub(form)
                   Dim text = Editor(form)
                   For Each item In {form.mnuSelInsReplace, form.mnuSelInsBefore, form.mnuSelInsAfter}
@@ -131,7 +131,7 @@ Public Class Form1Tests
                   form.AxHTMLed1.DocumentHTML = "a[b]c"
                   Editor(form).Select(1, 3)
                   form.MenuItem6.PerformClick()
-                  Assert.Equal("a<SPAN style=""color=green"">[b]</SPAN>c", form.AxHTMLed1.DocumentHTML)
+                  Assert.Equal("a<SPAN style=""color:green"">[b]</SPAN>c", form.AxHTMLed1.DocumentHTML)
               End Sub)
     End Sub
 

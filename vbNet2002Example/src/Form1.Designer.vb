@@ -14,7 +14,7 @@ Partial Public Class Form1
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSelFormatSpan As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSelInsAfter As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSelInsBefore As System.Windows.Forms.MenuItem
@@ -25,7 +25,7 @@ Partial Public Class Form1
     Friend WithEvents mnuOptImgInsertNoFTP As System.Windows.Forms.MenuItem
     Friend WithEvents AxHTMLed1 As AxlorbeVia.AxHTMLed
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents mnuOptImgUploadFalg As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOptImgUploadFlag As System.Windows.Forms.MenuItem
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
     Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuOptSpellCheck As System.Windows.Forms.MenuItem
@@ -39,7 +39,7 @@ Partial Public Class Form1
     Friend WithEvents MenuItem16 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem17 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuEditUndo As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem22 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFileExit As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem25 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuEditPaste As System.Windows.Forms.MenuItem
     Friend WithEvents mnuOpenSegment As System.Windows.Forms.MenuItem
@@ -61,7 +61,7 @@ Partial Public Class Form1
         Me.mnuSaveToFile = New System.Windows.Forms.MenuItem
         Me.mnuSaveToWebServer = New System.Windows.Forms.MenuItem
         Me.MenuItem8 = New System.Windows.Forms.MenuItem
-        Me.MenuItem22 = New System.Windows.Forms.MenuItem
+        Me.mnuFileExit = New System.Windows.Forms.MenuItem
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
         Me.mnuEditCut = New System.Windows.Forms.MenuItem
         Me.mnuEditCopy = New System.Windows.Forms.MenuItem
@@ -72,7 +72,7 @@ Partial Public Class Form1
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
         Me.mnuOptLock = New System.Windows.Forms.MenuItem
         Me.MenuItem16 = New System.Windows.Forms.MenuItem
-        Me.mnuOptImgUploadFalg = New System.Windows.Forms.MenuItem
+        Me.mnuOptImgUploadFlag = New System.Windows.Forms.MenuItem
         Me.mnuOptImgInsertNoFTP = New System.Windows.Forms.MenuItem
         Me.mnuOptImgUploadAllLocal = New System.Windows.Forms.MenuItem
         Me.MenuItem17 = New System.Windows.Forms.MenuItem
@@ -85,7 +85,7 @@ Partial Public Class Form1
         Me.mnuSelInsBefore = New System.Windows.Forms.MenuItem
         Me.mnuSelInsAfter = New System.Windows.Forms.MenuItem
         Me.MenuItem5 = New System.Windows.Forms.MenuItem
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem
+        Me.mnuSelFormatSpan = New System.Windows.Forms.MenuItem
         CType(Me.AxHTMLed1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -117,7 +117,7 @@ Partial Public Class Form1
         'MenuItem1
         '
         Me.MenuItem1.Index = 0
-        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuOpenSegment, Me.mnuSaveToFile, Me.mnuSaveToWebServer, Me.MenuItem8, Me.MenuItem22})
+        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuOpenSegment, Me.mnuSaveToFile, Me.mnuSaveToWebServer, Me.MenuItem8, Me.mnuFileExit})
         Me.MenuItem1.Text = "File"
         '
         'mnuOpenSegment
@@ -140,10 +140,10 @@ Partial Public Class Form1
         Me.MenuItem8.Index = 3
         Me.MenuItem8.Text = "-"
         '
-        'MenuItem22
+        'mnuFileExit
         '
-        Me.MenuItem22.Index = 4
-        Me.MenuItem22.Text = "Exit"
+        Me.mnuFileExit.Index = 4
+        Me.mnuFileExit.Text = "Exit"
         '
         'MenuItem2
         '
@@ -200,13 +200,13 @@ Partial Public Class Form1
         'MenuItem16
         '
         Me.MenuItem16.Index = 1
-        Me.MenuItem16.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuOptImgUploadFalg, Me.mnuOptImgInsertNoFTP, Me.mnuOptImgUploadAllLocal})
+        Me.MenuItem16.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuOptImgUploadFlag, Me.mnuOptImgInsertNoFTP, Me.mnuOptImgUploadAllLocal})
         Me.MenuItem16.Text = "Images"
         '
-        'mnuOptImgUploadFalg
+        'mnuOptImgUploadFlag
         '
-        Me.mnuOptImgUploadFalg.Index = 0
-        Me.mnuOptImgUploadFalg.Text = "Always Upload Images"
+        Me.mnuOptImgUploadFlag.Index = 0
+        Me.mnuOptImgUploadFlag.Text = "Always Upload Images"
         '
         'mnuOptImgInsertNoFTP
         '
@@ -231,7 +231,7 @@ Partial Public Class Form1
         'MenuItem4
         '
         Me.MenuItem4.Index = 3
-        Me.MenuItem4.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSelAsText, Me.mnuSelAsHTML, Me.MenuItem25, Me.MenuItem5, Me.MenuItem6})
+        Me.MenuItem4.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSelAsText, Me.mnuSelAsHTML, Me.MenuItem25, Me.MenuItem5, Me.mnuSelFormatSpan})
         Me.MenuItem4.Text = "Selection"
         '
         'mnuSelAsText
@@ -270,10 +270,10 @@ Partial Public Class Form1
         Me.MenuItem5.Index = 3
         Me.MenuItem5.Text = "-"
         '
-        'MenuItem6
+        'mnuSelFormatSpan
         '
-        Me.MenuItem6.Index = 4
-        Me.MenuItem6.Text = "Format Selection as SPAN"
+        Me.mnuSelFormatSpan.Index = 4
+        Me.mnuSelFormatSpan.Text = "Format Selection as SPAN"
         '
         'Form1
         '

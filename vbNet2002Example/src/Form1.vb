@@ -137,7 +137,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' End stops the process at once; FormClosing handlers and Dispose do not run.
     ''' </summary>
-    Private Sub MenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
+    Private Sub mnuFileExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
         End
     End Sub
 
@@ -171,11 +171,11 @@ Partial Public Class Form1
         AxHTMLed1.SpellCheck()
     End Sub
 
-    Private Sub mnuOptImgUploadFalg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptImgUploadFalg.Click
+    Private Sub mnuOptImgUploadFlag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptImgUploadFlag.Click
         ' The check is read back from the control after toggling, so the menu mirrors the flag
         ' instead of keeping its own copy.
         AxHTMLed1.UploadImages = Not AxHTMLed1.UploadImages
-        mnuOptImgUploadFalg.Checked = AxHTMLed1.UploadImages
+        mnuOptImgUploadFlag.Checked = AxHTMLed1.UploadImages
     End Sub
 
     Private Sub mnuOptImgInsertNoFTP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptImgInsertNoFTP.Click
@@ -215,7 +215,7 @@ Partial Public Class Form1
         AxHTMLed1.InsertAtCursor("<A href="""" style=""color:BLUE"">MAILMERGEFIELD</A>", lorbeVia.ed_InsertType.ed_Insert_after_Selection)
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+    Private Sub mnuSelFormatSpan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelFormatSpan.Click
         AxHTMLed1.FormatSelection("<SPAN style=""color:green"">", "</SPAN>")
     End Sub
 

@@ -130,7 +130,7 @@ Public Class Form1Tests
         Drive(Sub(form)
                   form.AxHTMLed1.DocumentHTML = "a[b]c"
                   Editor(form).Select(1, 3)
-                  form.MenuItem6.PerformClick()
+                  form.mnuSelFormatSpan.PerformClick()
                   Assert.Equal("a<SPAN style=""color:green"">[b]</SPAN>c", form.AxHTMLed1.DocumentHTML)
               End Sub)
     End Sub
@@ -169,7 +169,7 @@ Public Module ExitProbe
         Dim form As New Form1
         form.Show()
         Application.DoEvents()
-        form.MenuItem22.PerformClick()
+        form.mnuFileExit.PerformClick()
         Return 3
     End Function
 End Module

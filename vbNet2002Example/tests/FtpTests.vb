@@ -40,13 +40,13 @@ Public Class FtpTests
     Public Sub AlwaysUploadImagesMakesTheImageButtonUpload()
         Dim image = Picture()
         Drive(Sub(form)
-                  form.mnuOptImgUploadFalg.PerformClick()
-                  Assert.True(form.mnuOptImgUploadFalg.Checked And form.AxHTMLed1.UploadImages)
+                  form.mnuOptImgUploadFlag.PerformClick()
+                  Assert.True(form.mnuOptImgUploadFlag.Checked And form.AxHTMLed1.UploadImages)
                   form.AxHTMLed1.DocumentHTML = ""
                   ToolBar(form).Items(5).PerformClick()
                   Assert.Equal("<IMG src=""" & SaveToURL & IO.Path.GetFileName(image) & """>", form.AxHTMLed1.DocumentHTML)
-                  form.mnuOptImgUploadFalg.PerformClick()
-                  Assert.False(form.mnuOptImgUploadFalg.Checked Or form.AxHTMLed1.UploadImages)
+                  form.mnuOptImgUploadFlag.PerformClick()
+                  Assert.False(form.mnuOptImgUploadFlag.Checked Or form.AxHTMLed1.UploadImages)
               End Sub, image)
         Assert.True(IO.File.Exists(Served & IO.Path.GetFileName(image)))
     End Sub

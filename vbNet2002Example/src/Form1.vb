@@ -123,8 +123,7 @@ Partial Public Class Form1
             ' Dir returns an empty string when the path does not exist, so the browser is started
             ' only if that exact executable is present.
             If Dir("C:\Program Files\Internet Explorer\IEXPLORE.EXE") <> "" Then
-                ' Window style 1 opens the browser in a normal window with focus.
-                Shell("C:\Program Files\Internet Explorer\IEXPLORE.EXE http://editor-vendor.example/showcontent.asp?pagetodisplay=sample/" & Me.Handle.ToString() & ".inc", 1)
+                Shell("C:\Program Files\Internet Explorer\IEXPLORE.EXE http://editor-vendor.example/showcontent.asp?pagetodisplay=sample/" & Me.Handle.ToString() & ".inc", AppWinStyle.NormalFocus)
             Else
                 MsgBox("Cant find your browser exe .. please edit the line of code before this one!!!", MsgBoxStyle.Information)
             End If

@@ -1,6 +1,6 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' One test a job of Form1 (shared/JOBS.md), through its menu and the editor's toolbar.
+' One test a job of Form1, through its menu and the editor's toolbar.
 Public Class Form1Tests
 
     <Fact>

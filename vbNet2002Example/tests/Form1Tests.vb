@@ -116,12 +116,14 @@ Public Class Form1Tests
         Const Field = "<A href="""" style=""color:BLUE"">MAILMERGEFIELD</A>"
         Drive(Sub(form)
                   Dim text = Editor(form)
+                  Dim results As New List(Of String)
                   For Each item In {form.mnuSelInsReplace, form.mnuSelInsBefore, form.mnuSelInsAfter}
                       form.AxHTMLed1.DocumentHTML = "a[b]c"
                       text.Select(1, 3)
                       item.PerformClick()
+                      results.Add(text.Text)
                   Next
-                  Assert.Equal("a[b]" & Field & "c", text.Text)
+                  Assert.Equal({"a" & Field & "c", "a" & Field & "[b]c", "a[b]" & Field & "c"}, results)
               End Sub)
     End Sub
 
